@@ -258,7 +258,7 @@ Namespace MSAccessDB
             Try
                 Dim sTableName As String = ""
                 If Me.TableNames.Count > 0 Then sTableName = Me.TableNames(0)
-                objResult = Me.DatabaseObject.ExecuteAndReturnDataSet(Me.GetStatement, Me.GetParameterCollection(Me.Fields, Me.Where))
+                objResult = Me.DatabaseObject.ExecuteAndReturnDataSet(Me.GetStatement, Me.GetParameterCollection(Me.Fields, Me.Where), sTableName)
             Catch objErr As Exception
                 DataAccessErrorLog.LogError(objErr.ToString)
                 Throw
@@ -611,7 +611,6 @@ Namespace MSAccessDB
 
 
         Private _procedurename As String
-        Private _parameters As FieldCollection
 
 #Region " Properties "
         Public Property ProcedureName() As String
@@ -623,12 +622,15 @@ Namespace MSAccessDB
             End Get
         End Property
 
+        ''' <summary>
+        ''' The procedure's parameters are its Fields, so the Execute methods bind their values.
+        ''' </summary>
         Public Property Parameters() As FieldCollection
             Set(ByVal Value As FieldCollection)
-                _parameters = Value
+                Me.Fields = Value
             End Set
             Get
-                Return (_parameters)
+                Return (Me.Fields)
             End Get
         End Property
 
@@ -639,10 +641,10 @@ Namespace MSAccessDB
         Public Overrides Function GetStatement() As String
             Dim objSB As New Text.StringBuilder(_procedurename)
             Try
-                If _parameters.Count > 0 Then
+                If Me.Parameters.Count > 0 Then
                     objSB.Append(" ")
+                    objSB.Append(GetParameterNamesAsStatement(Me.Parameters))
                 End If
-                objSB.Append(GetParameterNamesAsStatement(Me.Parameters))
             Catch objErr As Exception
                 DataAccessErrorLog.LogError(objErr.ToString)
                 Throw
