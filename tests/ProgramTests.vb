@@ -9,7 +9,7 @@ Public Class ProgramTests
     ''' </summary>
     Private Shared Sub WhileRunning(ByVal pAction As Action(Of Form), ByVal pRun As Action)
         Dim objTimer As New Timer With {.Interval = 200}
-        AddHandler objTimer.Tick, Sub() pAction(Application.OpenForms(Application.OpenForms.Count - 1))
+        AddHandler objTimer.Tick, Sub() If Application.OpenForms.Count > 0 Then pAction(Application.OpenForms(Application.OpenForms.Count - 1))
         objTimer.Start()
         Try
             pRun()
