@@ -90,6 +90,7 @@ Public Class DataAccessTests
         Dim objParams As New ParameterCollection
         objParams.Add("@Name", "yearly")
         Assert.Equal(0, objDatabase.ExecuteScalar("SELECT Size FROM Backups WHERE Name = @Name", objParams))
+        Assert.Equal(0, objDatabase.ExecuteScalar("SELECT SUM(Size) FROM Backups WHERE Name = @Name", objParams))
     End Sub
 
     <Fact>
@@ -107,6 +108,15 @@ Public Class DataAccessTests
     Public Sub AFailingQueryIsRethrownAndLeavesItsQueryInTheDayLog()
         Assert.Throws(Of OleDb.OleDbException)(Function() NewDatabase().ExecuteNonQuery("DELETE FROM Missing", New ParameterCollection))
         Assert.Contains("Query: DELETE FROM Missing", IO.File.ReadAllText(LogFile))
+
+        ' A log file that cannot be opened gives its own error, not a null reference.
+        IO.File.Delete(LogFile)
+        IO.Directory.CreateDirectory(LogFile)
+        Try
+            Assert.IsNotType(Of NullReferenceException)(Record.Exception(Sub() DataAccessErrorLog.LogError("lost")))
+        Finally
+            IO.Directory.Delete(LogFile)
+        End Try
     End Sub
 
     <Fact>
@@ -115,13 +125,14 @@ Public Class DataAccessTests
         objSelect.TableNames.AddRange({"Backups", "Tables"})
         objSelect.Fields.Add(New Field("Name", "Backups", True))
         objSelect.Fields.Add(New Field("Size", "Tables", "TableSize"))
+        objSelect.Fields.Add(New Field("Kind", "'full'") With {.SelectFieldName = False})
         objSelect.Where.Add(New WhereClauseBlock(New Field("Id", "Backups", True), Operators.EQUAL, New Field("BackupId", "Tables", True)))
         objSelect.Where.Add(New WhereClauseBlock(New Field("Size"), Operators.GREATER_THAN, New FieldValue(100, "MinSize")))
         objSelect.Where.Add(New WhereClauseBlock(New Field("Name"), Operators.EQUAL, New FieldValue("nightly", "Name"), "OR"))
         objSelect.GroupByFields.Add(New Field("Name", "Backups", True))
         objSelect.OrderByFields.Add("Name DESC")
 
-        Assert.Equal("SELECT Backups.Name,Tables.Size AS [TableSize] FROM Backups,Tables WHERE ( Backups.Id = Tables.BackupId ) AND ( Size > @MinSize ) OR ( Name = @Name ) GROUP BY Backups.Name ORDER BY Name DESC",
+        Assert.Equal("SELECT Backups.Name,Tables.Size AS [TableSize],'full' FROM Backups,Tables WHERE ( Backups.Id = Tables.BackupId ) AND ( Size > @MinSize ) OR ( Name = @Name ) GROUP BY Backups.Name ORDER BY Name DESC",
                      Text.RegularExpressions.Regex.Replace(objSelect.GetStatement(), " +", " ").Trim())
         Dim objParams As ParameterCollection = objSelect.GetParameterCollection(objSelect.Fields, objSelect.Where)
         Assert.Equal({"@MinSize", "@Name"}, objParams.Cast(Of OleDb.OleDbParameter).Select(Function(pParam) pParam.ParameterName))

@@ -388,7 +388,7 @@ Namespace MSAccessDB
             Dim objFieldWhereParamLeft As OleDb.OleDbParameter
 
             For intCounter = 0 To pFields.Count - 1
-                If Not IsNothing(pFields.Item(intCounter).FieldValue) Then
+                If Not IsNothing(pFields.Item(intCounter).FieldValue) And pFields.Item(intCounter).SelectFieldName Then
                     objFieldParam = New OleDb.OleDbParameter(GetParameterName(pFields.Item(intCounter).FieldName), pFields.Item(intCounter).FieldValue)
                     objParams.Add(objFieldParam)
                 End If
@@ -479,9 +479,8 @@ Namespace MSAccessDB
                 objSb.Append(Me.GetWhereStatement())
                 If Me.GroupByFields.Count > 0 Then
                     objSb.Append(" GROUP BY ")
-                    ' Reuses the select-list formatter, so group-by fields are written like select
-                    ' columns, including any alias.
-                    objSb.Append(Me.GetFieldNamesAsStatement(Me.GroupByFields))
+                    ' Group-by fields are written like order-by fields, with no alias.
+                    objSb.Append(Me.GetOrderByStatement(Me.GroupByFields))
                 End If
 
                 If Me.OrderByFields.Count > 0 Then

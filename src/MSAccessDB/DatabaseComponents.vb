@@ -75,7 +75,7 @@ Namespace MSAccessDB
                 ' and is never swallowed.
                 Throw
             Finally
-                fs.Close()
+                If Not IsNothing(fs) Then fs.Close()
             End Try
         End Sub
 
@@ -228,7 +228,7 @@ Namespace MSAccessDB
 
         ''' <summary>
         ''' Returns the first column of the first row as an Integer; when the query yields no rows
-        ''' the result stays 0.
+        ''' or a null value the result stays 0.
         ''' </summary>
         Public Function ExecuteScalar(ByVal pQuery As String, ByRef pParams As ParameterCollection, ByRef pConnection As OleDb.OleDbConnection) As Object
             Dim result As Integer = 0
@@ -236,7 +236,8 @@ Namespace MSAccessDB
             Try
                 cmd = New OleDb.OleDbCommand(pQuery, pConnection)
                 AddParameters(pParams, cmd.Parameters)
-                result = cmd.ExecuteScalar
+                Dim objValue As Object = cmd.ExecuteScalar
+                If Not IsDBNull(objValue) Then result = objValue
             Catch objErr As Exception
                 DataAccessErrorLog.LogError(objErr.ToString)
                 DataAccessErrorLog.LogError("Query: " & pQuery)
