@@ -46,7 +46,7 @@ Public Class ValidationControlCollection
         Index = 0
         With Me
             While Index <= .Count - 1
-                If CType(Item(Index).ControlObj.name, Object).toupper = ControlName.ToUpper Then
+                If Item(Index).ControlObj.Name.ToUpper = ControlName.ToUpper Then
                     Return Index
                 End If
                 Index = Index + 1

@@ -123,7 +123,7 @@ Namespace MSAccessDB
                 Return CType(List.Item(pIndex), Field)
             End Get
             Set(ByVal Value As Field)
-                List.Item(pIndex) = CType(Value, Field)
+                List.Item(pIndex) = Value
             End Set
         End Property
 

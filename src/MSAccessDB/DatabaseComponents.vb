@@ -243,7 +243,7 @@ Namespace MSAccessDB
                 DataAccessErrorLog.LogError("Query: " & pQuery)
                 Throw
             End Try
-            Return CInt(result)
+            Return result
         End Function
 
         ''' <summary>

@@ -16,7 +16,7 @@ Namespace MSAccessDB
                 Return CType(List.Item(pIndex), OleDb.OleDbParameter)
             End Get
             Set(ByVal Value As OleDb.OleDbParameter)
-                List.Item(pIndex) = CType(Value, OleDb.OleDbParameter)
+                List.Item(pIndex) = Value
             End Set
         End Property
 
